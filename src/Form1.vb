@@ -3,12 +3,12 @@ Public Class Form1
     Private Sub btnWindow_Click(sender As Object, e As EventArgs) Handles btnWindow.Click
         ' 1 selects window mode and 0 full screen; it is set before Main is called.
         WindowMode = 1
-        Call Main()
+        Call MainModule.Main()
     End Sub
 
     Private Sub btnFullScreen_Click(sender As Object, e As EventArgs) Handles btnFullScreen.Click
         WindowMode = 0
-        Call Main()
+        Call MainModule.Main()
     End Sub
 
     Private Sub btnConfig_Click(sender As Object, e As EventArgs) Handles btnConfig.Click

@@ -194,6 +194,13 @@ Public Module MainModule
         ' Wraps to 0 at 999999. ItemMain excludes 0, so no item falls there.
         vGameTime = (vGameTime + 1) Mod 999999   'ゲーム時間
     End Sub
+    '背景描画
+    '　難易度の背景をvScrollYだけ下へずらし、隙間が出ないよう上に繰り返す
+    Public Sub DrawBackGround()
+        Dim vY As Integer = vScrollY Mod 480
+        DrawGraph(160, vY - 480, hBack(vStage), 0)
+        DrawGraph(160, vY, hBack(vStage), 0)
+    End Sub
     'ゲームクリア処理
     '　画面表示
     '　スコア
