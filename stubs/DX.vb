@@ -50,8 +50,13 @@ Public Module DX
         Protected Overrides Sub OnKeyUp(e As KeyEventArgs)
             Held.Remove(e.KeyCode)
         End Sub
-        Protected Overrides Sub OnDeactivate(e As EventArgs)
+        ' A key released in another window, a dialog over this one too, must not stay held.
+        Protected Overrides Sub OnLostFocus(e As EventArgs)
             Held.Clear()
+        End Sub
+        ' Takes the keys back once a dialog over it has closed.
+        Protected Overrides Sub OnEnabledChanged(e As EventArgs)
+            If Enabled Then BeginInvoke(New MethodInvoker(AddressOf Focus))
         End Sub
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
             e.Graphics.DrawImage(fFront, ClientRectangle)
@@ -81,7 +86,7 @@ Public Module DX
         fBack = New Bitmap(640, 480)
         fFront = New Bitmap(640, 480)
         fDraw = Graphics.FromImage(fBack)
-        fWindow = New DxWindow With {.Text = fTitle, .KeyPreview = True, .StartPosition = FormStartPosition.CenterScreen}
+        fWindow = New DxWindow With {.Text = fTitle, .StartPosition = FormStartPosition.CenterScreen}
         If fWindowMode = 0 Then
             fWindow.FormBorderStyle = FormBorderStyle.None
             fWindow.StartPosition = FormStartPosition.Manual
