@@ -4,9 +4,9 @@
 ''' </summary>
 Public Class Enemy
     Inherits Sprite
-    Private ReadOnly vHP() As Integer = {1, 2, 3, 4, 6, 8, 100, 300}
-    Private ReadOnly vScore() As Integer = {100, 200, 300, 400, 500, 600, 5000, 30000}
-    Private ReadOnly vFire() As Integer = {120, 100, 90, 80, 70, 60, 40, 30}     '発射間隔(フレーム)
+    Private Shared ReadOnly vHP() As Integer = {1, 2, 3, 4, 6, 8, 100, 300}
+    Private Shared ReadOnly vScore() As Integer = {100, 200, 300, 400, 500, 600, 5000, 30000}
+    Private Shared ReadOnly vFire() As Integer = {120, 100, 90, 80, 70, 60, 40, 30}     '発射間隔(フレーム)
     Public HP As Integer
     Private fType As Integer
     Private fMove As Integer        '移動パターン 0=直進 1=蛇行 3=自機の位置へ

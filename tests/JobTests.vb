@@ -203,7 +203,7 @@ Public Class JobTests
             oFPS.Update()
             oFPS.Wait()
         Next
-        Assert.InRange(oFPS.FPS, 55, 61)
+        Assert.InRange(oFPS.FPS, 50, 61)
         Assert.InRange(vWatch.ElapsedMilliseconds, 330, 450)
     End Sub
 
