@@ -134,6 +134,7 @@ Public Class JobTests
         Assert.Equal(160, oFighter.X)
         Assert.InRange(Count(oShot), 5, 10)
         Assert.Equal(0, Count(oEnemy))
+        ShotClear()
         vGameTime = 249
         Frames(12)
         Assert.Equal(1, Count(oEnemy))
