@@ -26,7 +26,7 @@ Module EnemyModule
     End Sub
     'ステージ
     '　250フレームごとに表の0-9番、アイテムの後(5100)にボスを一度だけ出す
-    '　PoperMainは0番のポッパーしか動かさないので、ポッパーが無い時だけ作る
+    '　ポッパーが残っている間は次を作らない
     Public Sub EnemyStage()
         If PopersCnt() <> 0 Then Exit Sub
         If vGameTime > 0 And vGameTime < 5000 And vGameTime Mod 250 = 0 Then

@@ -23,9 +23,9 @@ Module HitCheckModule
         Public H As Double
     End Structure
     ''' <summary>
-    ''' Two boxes hit when their X gap and Y gap are each within half their summed sizes. Touching
-    ''' edges count. For example, a 4-wide box and a 16-wide sprite hit while the X gap is 10 or
-    ''' less.
+    ''' Two boxes hit when the X gap and Y gap between their centres are each within half their
+    ''' summed sizes. Touching edges count. For example, a 4-wide box and a 16-wide sprite hit while
+    ''' the X gap between their centres is 10 or less.
     ''' </summary>
     Public Function IsHit(ByVal pObj1 As Sprite, ByVal pObj2 As Sprite, Optional ByVal pPlayerFlag As Integer = 0) As Integer
         Dim objP As HitCheckInfo    'オブジェクト1
@@ -49,8 +49,8 @@ Module HitCheckModule
         objT.H = pObj2.Height
 
         Dim obj As HitCheckInfo     '判定用
-        obj.X = Math.Abs(objP.X - objT.X)
-        obj.Y = Math.Abs(objP.Y - objT.Y)
+        obj.X = Math.Abs((objP.X + objP.W / 2) - (objT.X + objT.W / 2))
+        obj.Y = Math.Abs((objP.Y + objP.H / 2) - (objT.Y + objT.H / 2))
         obj.W = (objP.W + objT.W) / 2
         obj.H = (objP.H + objT.H) / 2
 

@@ -9,14 +9,16 @@ Module PoperModule
 
         ' Spawners act only on ticks 10, 20, 30 and so on; tick 0 is skipped.
         If vGameTime > 0 And vGameTime Mod 10 = 0 Then
-            If PoperExists(vId) = 1 Then
-                oPoper(vId).Pop()
+            For vId = 0 To 100 - 1
+                If PoperExists(vId) = 1 Then
+                    oPoper(vId).Pop()
 
-                ' The slot is freed once PopEnd is 1, leaving room for PoperMake.
-                If oPoper(vId).PopEnd = 1 Then
-                    oPoper(vId) = Nothing
+                    ' The slot is freed once PopEnd is 1, leaving room for PoperMake.
+                    If oPoper(vId).PopEnd = 1 Then
+                        oPoper(vId) = Nothing
+                    End If
                 End If
-            End If
+            Next
 
         End If
 

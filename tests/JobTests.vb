@@ -138,6 +138,11 @@ Public Class JobTests
         vGameTime = 249
         Frames(12)
         Assert.Equal(1, Count(oEnemy))
+        ' A second spawner, in the next slot, pops beside the wave's.
+        PoperMake(300, 0, 0, 0, 1)
+        Frames(10)
+        Assert.Equal(3, Count(oEnemy))
+        Assert.Null(oPoper(1))
     End Sub
 
     ' Job 7: a bullet costs a shield mark, and the blinking ship is passed over.
@@ -145,7 +150,12 @@ Public Class JobTests
     Sub BulletCostsShieldThenTheShipIsPassedOver()
         NewGame(2)
         sConfig.AutoBomb = 1
-        BalletMake(oFighter.X + 8, oFighter.Y + 8, 0, 0)
+        ' A bullet right of the core, not over it, misses; one over the core from its top-left hits.
+        BalletMake(oFighter.X + 24, oFighter.Y + 8, 0, 0)
+        HitCheckMain()
+        Assert.Equal(3, oFighter.HP)
+        BalletClear()
+        BalletMake(oFighter.X, oFighter.Y, 0, 0)
         HitCheckMain()
         Assert.Equal(2, oFighter.HP)
         Assert.Equal(1, oFighter.IsInvinsible)
