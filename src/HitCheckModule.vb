@@ -129,7 +129,7 @@ Module HitCheckModule
             If ItemExists(id) = 1 Then
                 If FighterExists() = 1 Then
                     If IsHit(oFighter, oItem(id), 0) = 1 Then  'アイテムを取得したら
-                        PlaySoundMem(hSItem, 1)
+                        PlaySoundMem(hSItem, DX_PLAYTYPE_BACK)
                         ' ItemKind 0 powers up the fighter and any other kind adds a bomb. Only
                         ' one item is collected per frame.
                         If oItem(id).ItemKind = 0 Then oFighter.PowerUp() Else oFighter.AddBomb()

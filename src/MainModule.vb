@@ -148,7 +148,7 @@ Public Module MainModule
     Public Sub StageInit()
         vScrollY = 0    '背景スクロール変数初期化
         vGameTime = 0
-        PlaySoundMem(hSBGM, 3)
+        PlaySoundMem(hSBGM, DX_PLAYTYPE_LOOP)
         Call SetFade(255)
     End Sub
     'ゲームメイン
@@ -165,10 +165,10 @@ Public Module MainModule
                 StopSoundMem(hSBGM)
                 StopSoundMem(hSBoss)
                 If vFadeFlag = 1 Then   'クリア
-                    PlaySoundMem(hSClear, 1)
+                    PlaySoundMem(hSClear, DX_PLAYTYPE_BACK)
                     Func = 400          'クリア画面へ
                 ElseIf vFadeFlag = 2 Then    'ゲームオーバー
-                    PlaySoundMem(hSGameOver, 3)
+                    PlaySoundMem(hSGameOver, DX_PLAYTYPE_LOOP)
                     Func = 500          'ゲームオーバー画面へ
                 End If
                 ' Reset so Clear adds its bonus on its first frame and both end screens time from
