@@ -61,7 +61,7 @@ Module RootSelectModule
                 vSelImage(SELECT_HARD) = 1
         End Select
 
-        For vCnt As Integer = 0 To 2
+        For vCnt As Integer = SELECT_EASY To SELECT_HARD
             ' Entries sit 150 pixels apart, at y = 55, 205 and 355.
             DrawGraph(160, 55 + vCnt * 150, ValiableAndConstModule.hSelection(vCnt, vSelImage(vCnt)), 0)
         Next
@@ -80,8 +80,8 @@ Module RootSelectModule
             If vPushUp = 0 Then
                 vSel -= 1
                 ' Wraps around, so Up from Easy lands on Hard.
-                If vSel < 0 Then
-                    vSel = 2
+                If vSel < SELECT_EASY Then
+                    vSel = SELECT_HARD
                 End If
                 vPushUp = 1
             End If
@@ -92,8 +92,8 @@ Module RootSelectModule
         If vJoy.Down = 1 Then
             If vPushDown = 0 Then
                 vSel += 1
-                If vSel > 2 Then
-                    vSel = 0
+                If vSel > SELECT_HARD Then
+                    vSel = SELECT_EASY
                 End If
                 vPushDown = 1
             End If
