@@ -4,9 +4,9 @@
 ''' </summary>
 Public Class Enemy
     Inherits Sprite
-    Private Shared ReadOnly vHP() As Integer = {1, 2, 3, 4, 6, 8, 100, 300}
-    Private Shared ReadOnly vScore() As Integer = {100, 200, 300, 400, 500, 600, 5000, 30000}
-    Private Shared ReadOnly vFire() As Integer = {120, 100, 90, 80, 70, 60, 40, 30}     '発射間隔(フレーム)
+    Private Shared ReadOnly vEnemyHP() As Integer = {1, 2, 3, 4, 6, 8, 100, 300}
+    Private Shared ReadOnly vEnemyScore() As Integer = {100, 200, 300, 400, 500, 600, 5000, 30000}
+    Private Shared ReadOnly vEnemyFire() As Integer = {120, 100, 90, 80, 70, 60, 40, 30}     '発射間隔(フレーム)
     Public HP As Integer
     Private fType As Integer
     Private fMove As Integer        '移動パターン 0=直進 1=蛇行 3=自機の位置へ
@@ -28,7 +28,7 @@ Public Class Enemy
         X = pX
         Y = pY
         Revise = 0
-        HP = vHP(pType)
+        HP = vEnemyHP(pType)
         fAng = AimAtan2(Me)
     End Sub
     Sub MoveEx()
@@ -47,7 +47,7 @@ Public Class Enemy
     End Sub
     '自機を狙って撃つ ボスは3方向、5方向
     Sub Fire()
-        If fCnt Mod vFire(fType) <> 0 Then Exit Sub
+        If fCnt Mod vEnemyFire(fType) <> 0 Then Exit Sub
         Dim vSpeed As Double = 2 + vStage
         If fType < 6 Then
             BalletMake(X + Width / 2 - 8, Y + Height / 2 - 8, AimAtan2(Me) + AngleToRadian(RandAng(10)), vSpeed)
@@ -61,7 +61,7 @@ Public Class Enemy
     End Sub
     ReadOnly Property Score As Integer
         Get
-            Return vScore(fType)
+            Return vEnemyScore(fType)
         End Get
     End Property
     ReadOnly Property IsBoss As Integer
