@@ -28,15 +28,15 @@ Public Class Poper
         Dim vPopY As Integer
         ' This one maps fPopEnemy to the enemy type passed to EnemyMake. Entries 10 to 12 all give
         ' type 7.
-        Dim vTmpENo() As Integer = {0, 1, 1, 2, 2, 3, 4, 4, 5, 6, 7, 7, 7}
+        Dim vEnemyType() As Integer = {0, 1, 1, 2, 2, 3, 4, 4, 5, 6, 7, 7, 7}
         'Enemyｵﾌﾞｼﾞｪｸﾄをセットする
         '　Enemyｸﾗｽのｲﾝｽﾀﾝｽを生成する
         Dim vPopEnemy As Integer
         ' Types 5 and 6 ignore fPopX and the spread. All others land at fPopX plus RandAng of
         ' fPopVX.
-        If vTmpENo(fPopEnemy) = 5 Then          'ment小
+        If vEnemyType(fPopEnemy) = 5 Then       'ment小
             vPopX = 448
-        ElseIf vTmpENo(fPopEnemy) = 6 Then      'boss(ｲﾝﾍﾞﾀﾞｰｽ)の場合X座標固定
+        ElseIf vEnemyType(fPopEnemy) = 6 Then   'boss(ｲﾝﾍﾞﾀﾞｰｽ)の場合X座標固定
             vPopX = 160
         Else
             vPopX = CInt(fPopX + RandAng(fPopVX))
@@ -47,7 +47,7 @@ Public Class Poper
         Else
             vPopY = fPopY
         End If
-        vPopEnemy = vTmpENo(fPopEnemy)
+        vPopEnemy = vEnemyType(fPopEnemy)
         vMove = vEnemyMove(fPopEnemy)
         EnemyMake(vPopEnemy, vPopX, vPopY, vMove)
         vPop = vPop + 1                 'セット済みポップ数を加算
